@@ -11,6 +11,7 @@ Public NotInheritable Class Value(Of aType)
             Return If(String.IsNullOrEmpty(_FieldName), _Value, GetValue())
         End Get
         Set(ByVal value As aType)
+            _Value = value
         End Set
     End Property
 
