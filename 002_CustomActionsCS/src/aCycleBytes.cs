@@ -57,6 +57,10 @@ namespace CustomActionsCS
         { get { return "Cycle Bytes SDK Sample"; } }
         string iProcessingStep.ShortName
         { get { return ((iProcessingStep)this).Name; } }
+        string iProcessingStep.DynamicName
+        { get { return ((iProcessingStep)this).Name; } }
+        string iProcessingStep.DynamicShortName
+        { get { return ((iProcessingStep)this).ShortName; } }
         string iProcessingStep.Description
         {
             get { return "Increment or decrement the values of all bytes in a file by specified amount."; }
@@ -65,9 +69,11 @@ namespace CustomActionsCS
         { get { return ((iProcessingStep)this).Description; } }
         Image iProcessingStep.Picture
         { get { return null; } }
-        string iProcessingStep.Group
+        Image iProcessingStep.Icon12
+        { get { return null; } }
+        ProcessingStepCategory iProcessingStep.Group
         {
-            get { return "Binary Tools"; }
+            get { return ProcessingStepCategory.FileTools; }
         }
         Color iProcessingStep.Color
         {
@@ -78,7 +84,7 @@ namespace CustomActionsCS
         bool iProcessingStep.HasOptions
         { get { return true; } }
         ProcessingStepType iProcessingStep.Type
-        { get { return ProcessingStepType.BINARY_TO_BINARY; } }
+        { get { return ProcessingStepType.StreamAction; } }
         public event iProcessingStep.OptionsChangedEventHandler OptionsChanged;
 
         ProcessingStepOptionsBase iProcessingStep.Options
