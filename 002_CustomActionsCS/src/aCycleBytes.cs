@@ -180,9 +180,9 @@ namespace CustomActionsCS
                         // Each branch adjusts once; the result lands in 0..255, as the byte cast
                         // below needs, only while Value stays within -255..255.
                         if (by > 255)
-                            by -= 255;
+                            by -= 256;
                         else if (by < 0)
-                            by += 255;
+                            by += 256;
 
                         // write the cycled byte
                         buffer[i] = (byte)by;
