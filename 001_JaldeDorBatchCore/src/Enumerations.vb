@@ -32,10 +32,7 @@ Public Class DDBPropertyAttribute
     End Sub
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
-
-        Dim b As Boolean = True
-
-        Return b
+        Return True
     End Function
 
     Public Overrides Function GetHashCode() As Integer
