@@ -129,7 +129,7 @@ Public MustInherit Class ProcessingStepBase
     ''' _TypeUI must not be Nothing, because Dictionary lookups with a null key throw.
     ''' </summary>
     Public Sub PrepareOptions()
-        Dim xx As iOptionsUI
+        Dim editor As iOptionsUI
 
         If _opgs.ContainsKey(_TypeUI) Then
 
@@ -138,15 +138,15 @@ Public MustInherit Class ProcessingStepBase
                 _opgs(_TypeUI) = CType(Activator.CreateInstance(_TypeUI), iOptionsUI)
             End If
 
-            xx = _opgs(_TypeUI)
+            editor = _opgs(_TypeUI)
         Else
-            xx = CType(Activator.CreateInstance(_TypeUI), iOptionsUI)
-            _opgs.Add(_TypeUI, xx)
+            editor = CType(Activator.CreateInstance(_TypeUI), iOptionsUI)
+            _opgs.Add(_TypeUI, editor)
         End If
 
         ' The shared editor is prepared with this step's options each time it is requested, so
         ' it always reflects the step that asked last.
-        xx.Prepare(Me._opt_internal)
+        editor.Prepare(Me._opt_internal)
 
     End Sub
 
