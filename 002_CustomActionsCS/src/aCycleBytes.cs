@@ -154,14 +154,13 @@ namespace CustomActionsCS
 
                 long totalBytes = 0;
 
-                // Works in fixed-size chunks, so the file is never held in memory whole; the Read
-                // count below must not exceed this length.
-                byte[] buffer = new byte[0x186a0];
+                // Works in fixed-size chunks, so the file is never held in memory whole.
+                byte[] buffer = new byte[100000];
                 int bytes = 0;
 
                 while (true)
                 {
-                    bytes = inputStream.Read(buffer, 0, 0x186a0);
+                    bytes = inputStream.Read(buffer, 0, buffer.Length);
 
                                         
                     // Read returns 0 only at end of stream; a shorter read is not the end, so the
@@ -171,7 +170,7 @@ namespace CustomActionsCS
 
                     // Only the first bytes entries hold data from this read; the rest may be left
                     // over from an earlier chunk.
-                    for (int i = 0; i <= bytes - 1; i++)
+                    for (int i = 0; i < bytes; i++)
                     {
                         // For a Value from -255 to 255 the sum lies between -255 and 510, so the
                         // short holds it exactly.
