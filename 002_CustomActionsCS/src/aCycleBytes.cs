@@ -152,8 +152,6 @@ namespace CustomActionsCS
 
                 short value = _opt.Value;
 
-                long totalBytes = 0;
-
                 // Works in fixed-size chunks, so the file is never held in memory whole.
                 byte[] buffer = new byte[100000];
                 int bytes = 0;
@@ -188,7 +186,6 @@ namespace CustomActionsCS
                     }
 
                     outputStream.Write(buffer, 0, bytes);
-                    totalBytes += bytes;
 
                 }
 
